@@ -15,11 +15,6 @@ Imports Passwordstate.Host
 Partial Class hosts_default
     Inherits System.Web.UI.Page
 
-    Public Sub New()
-        AddHandler RadGrid1.ItemDataBound, AddressOf RadGrid1_ItemDataBound
-    End Sub
-
-
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         If Not Page.IsPostBack Then
@@ -309,6 +304,30 @@ Partial Class hosts_default
 
             End Select
         End If
+    End Sub
+
+
+    Protected Sub RadGrid1_ItemDataBound(sender As Object, e As Telerik.Web.UI.GridItemEventArgs) Handles RadGrid1.ItemDataBound
+
+        If TypeOf e.Item Is GridDataItem Then
+
+            Dim item As GridDataItem = e.Item
+            Dim MenuValue As String = item.GetDataKeyValue("CredentialID") & "¿" & item.GetDataKeyValue("HostName") & "¿" & item.GetDataKeyValue("Description") & "¿" & item.GetDataKeyValue("PasswordID")
+
+            Dim menu As RadMenu = item.FindControl("RadMenu1")
+            For Each MenuItem As RadMenuItem In menu.Items(0).Items
+                MenuItem.Value = MenuValue
+            Next
+
+            Dim PasswordListImage As Image = item.FindControl("PasswordListImage")
+            If item.GetDataKeyValue("PasswordID").ToString() = "0" Then
+                PasswordListImage.Visible = False
+            Else
+                PasswordListImage.ImageUrl = "~/images/" & item.GetDataKeyValue("ImageFileName").ToString()
+            End If
+
+        End If
+
     End Sub
 
 
