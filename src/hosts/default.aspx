@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" EnableEventValidation="true" ViewStateEncryptionMode="Always" CodeFile="default.aspx.vb" Inherits="hosts_default" %>
+<%@ Page Language="VB" AutoEventWireup="false" EnableEventValidation="true" CodeBehind="default.aspx.vb" Inherits="hosts_default" %>
 
 <!DOCTYPE html>
 
