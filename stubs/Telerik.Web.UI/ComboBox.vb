@@ -34,8 +34,12 @@ Namespace Telerik.Web.UI
             RaiseEvent SelectedIndexChanged(Me, New RadComboBoxSelectedIndexChangedEventArgs)
         End Sub
 
-        Protected Overrides Sub Render(writer As HtmlTextWriter)
+        Protected Overrides Sub OnPreRender(e As EventArgs)
             ClientEvents.Register(Page)
+            MyBase.OnPreRender(e)
+        End Sub
+
+        Protected Overrides Sub Render(writer As HtmlTextWriter)
             Dim script As String = "var a=telerikEventArgs(this.value,this.options[this.selectedIndex].text);"
             If OnClientSelectedIndexChanging <> "" Then script &= OnClientSelectedIndexChanging & "(this,a);"
             script &= "if(a.cancelled){this.value=" & HttpUtility.JavaScriptStringEncode(SelectedValue, True) & "}"

@@ -22,8 +22,12 @@ Namespace Telerik.Web.UI
             RaiseEvent ItemClick(Me, New RadMenuEventArgs(Items(path(0)).Items(path(1))))
         End Sub
 
-        Protected Overrides Sub Render(writer As HtmlTextWriter)
+        Protected Overrides Sub OnPreRender(e As EventArgs)
             ClientEvents.Register(Page)
+            MyBase.OnPreRender(e)
+        End Sub
+
+        Protected Overrides Sub Render(writer As HtmlTextWriter)
             writer.Write("<div id=""" & ClientID & """ style=""" & Style.Value & """>")
             For rootIndex As Integer = 0 To Items.Count - 1
                 Dim root As RadMenuItem = Items(rootIndex)
