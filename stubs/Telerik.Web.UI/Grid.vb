@@ -74,10 +74,11 @@ Namespace Telerik.Web.UI
             If CurrentPageIndex * PageSize >= RecordCount Then CurrentPageIndex = 0
             Dim first As Integer = If(AllowPaging, CurrentPageIndex * PageSize, 0)
             Dim last As Integer = If(AllowPaging, Math.Min(first + PageSize, RecordCount), RecordCount) - 1
+            Dim columns As List(Of GridTemplateColumn) = VisibleColumns()
             Controls.Clear()
             For i As Integer = first To last
                 Dim item As New GridDataItem(view(i), MasterTableView.DataKeyNames) With {.ID = "i" & (i - first)}
-                For Each column As GridTemplateColumn In VisibleColumns()
+                For Each column As GridTemplateColumn In columns
                     Dim cell As New TableCell
                     column.ItemTemplate.InstantiateIn(cell)
                     item.Cells.Add(cell)
