@@ -114,16 +114,7 @@ Partial Class hosts_default
     Sub QueryGatewayconfigured()
 
         Dim GatewayConfigPath As String = ""
-        Dim Message As String = ""
-        Dim GateWayAPIKey As String = ""
-        Dim GatewayPort As String = ""
-        Dim username As String = ""
-        Dim encryptedpassword As String = ""
         Dim GatewayConfigContents As String = ""
-        Dim GatewayConfigFileData As String = ""
-        Dim SecureString As String = ""
-        Dim SSHPrivateKey As String = ""
-        Dim Gatewaylockdown As String = ""
 
         Try
 
@@ -211,7 +202,6 @@ Partial Class hosts_default
 
     Private Function QueryIfUserHasPermissions(PasswordID As String) As Boolean
 
-        Dim IsValid As Boolean
         Dim AccessAllowed As Boolean = False
         Dim PasswordIDs(0) As String
         PasswordIDs(0) = PasswordID
@@ -223,8 +213,7 @@ Partial Class hosts_default
         End If
         dt.Dispose()
 
-        IsValid = AccessAllowed
-        Return IsValid
+        Return AccessAllowed
 
     End Function
 
@@ -339,7 +328,6 @@ Partial Class hosts_default
 
     Sub PopulateStatsFields()
 
-        Dim HostIDs As String = ""
         Dim dt As New DataTable
 
         dt = QueryHostStatistics()
