@@ -132,9 +132,9 @@ Partial Class hosts_default
             End If
 
         Catch ex As Exception
-            System.Web.HttpContext.Current.Session("ErrorCode") = ex.Message.ToString()
-            System.Web.HttpContext.Current.Session("stacktrace") = ex.StackTrace.ToString()
-            AddDebugInfoData("General Error", "Error Code = " & ex.Message.ToString() & ", StackTrace = " & ex.StackTrace.ToString(), "Error")
+            System.Web.HttpContext.Current.Session("ErrorCode") = ex.Message
+            System.Web.HttpContext.Current.Session("stacktrace") = ex.StackTrace
+            AddDebugInfoData("General Error", "Error Code = " & ex.Message & ", StackTrace = " & ex.StackTrace, "Error")
         End Try
 
     End Sub
@@ -243,7 +243,7 @@ Partial Class hosts_default
         GridActionsComboBox.SelectedValue = "Grid Layout Actions..."
 
         Dim windowScript = "displayPopupMessage('Grid Settings Successfully Saved.');"
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "runJavaScript", windowScript.ToString(), True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "runJavaScript", windowScript, True)
 
 
     End Sub
@@ -251,7 +251,7 @@ Partial Class hosts_default
 
     Protected Sub RadMenu1_ItemClick(sender As Object, e As Telerik.Web.UI.RadMenuEventArgs)
 
-        Dim MyValue As String = e.Item.Value.ToString()
+        Dim MyValue As String = e.Item.Value
         Dim args As String() = MyValue.Split("¿"c)
         Dim PermissionsValid As Boolean = True
 
@@ -281,7 +281,7 @@ Partial Class hosts_default
                     RadGrid1.Rebind()
 
                     Dim windowScript3 = "displayPopupMessage('Remote Session Credential Successfully Deleted');"
-                    ScriptManager.RegisterStartupScript(Me, Me.GetType(), "OpenWindow", windowScript3.ToString(), True)
+                    ScriptManager.RegisterStartupScript(Me, Me.GetType(), "OpenWindow", windowScript3, True)
 
                 Case "View Permissions"
 
