@@ -88,7 +88,7 @@ Partial Class hosts_default
 
             If Session("BrowserRSL") = "True" Then
                 If Session("GateWayConfigured") = "False" Then
-                    QueryGatewayconfigured()
+                    QueryGatewayConfigured()
                 Else
                     GatewayAlert.Visible = False
                 End If
@@ -111,7 +111,7 @@ Partial Class hosts_default
     End Sub
 
 
-    Sub QueryGatewayconfigured()
+    Sub QueryGatewayConfigured()
 
         Dim GatewayConfigPath As String = ""
         Dim GatewayConfigContents As String = ""
@@ -280,8 +280,8 @@ Partial Class hosts_default
                     RadGrid1.DataSource = QueryRemoteSessionCredentials("")
                     RadGrid1.Rebind()
 
-                    Dim windowScript3 = "displayPopupMessage('Remote Session Credential Successfully Deleted');"
-                    ScriptManager.RegisterStartupScript(Me, Me.GetType(), "OpenWindow", windowScript3, True)
+                    Dim windowScript = "displayPopupMessage('Remote Session Credential Successfully Deleted');"
+                    ScriptManager.RegisterStartupScript(Me, Me.GetType(), "OpenWindow", windowScript, True)
 
                 Case "View Permissions"
 
