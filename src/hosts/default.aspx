@@ -11,9 +11,9 @@
 <script type="text/javascript" src="/App_JScript/clipboard.min.js"></script>
 <title></title>
 <asp:Literal runat="server" ID="litHead"></asp:Literal>
-<telerik:radcodeblock runat="server">
+<telerik:RadCodeBlock runat="server">
         <link rel="stylesheet" href="<%=Telerik.Web.SkinRegistrar.GetWebResourceUrl(Page, GetType(Telerik.Web.UI.RadGrid), "Telerik.Web.UI.Skins.Metro.Common.radActionsSprite.png")%>" />
-</telerik:radcodeblock>
+</telerik:RadCodeBlock>
 <style type="text/css">
   
     #message{
@@ -66,10 +66,10 @@
         var item = eventArgs.get_item();
 
         // ¿ is used so we can extract multiple values
-        // Arg(0) = HostID 
+        // Arg(0) = CredentialID
         // Arg(1) = HostName
-        // Arg(2) = PermissionCount 
-        // Arg(3) = Unmanaged
+        // Arg(2) = Description
+        // Arg(3) = PasswordID
 
         var commandArgs = item.get_value().split("¿");
         
@@ -135,7 +135,7 @@
                                     </div>
                                 </div>      
                             </div>
-                            <telerik:RaddockLayout runat="server" ID="RadDockLayout1" Skin="Metro" RenderingMode="Native">
+                            <telerik:RadDockLayout runat="server" ID="RadDockLayout1" Skin="Metro" RenderingMode="Native">
                                 <table style="width: 100%;">
                                     <tr>
                                         <td runat="server" id="RadDockColumn1" style="vertical-align: top;">
